@@ -1,0 +1,51 @@
+Namespace Core
+
+''' <summary>
+''' Hsp archive with a fixed name. It may be missing and has no version, so it counts as valid as
+''' soon as a path is set.
+''' </summary>
+Public Class ApdHspFile
+    Inherits ApdResource
+
+#Region "Private constants"
+    Private Const C_S_REGEX_FILENAMEPATTERN As String = "hsp.zip"
+    Private Const C_S_IO_FILESEARCHPATERNS As String = "hsp.zip"
+#End Region
+
+#Region "Properties"
+    Public Overrides ReadOnly Property FileNamePattern As String
+        Get
+            Return C_S_REGEX_FILENAMEPATTERN
+        End Get
+    End Property
+#End Region
+
+#Region "ctors"
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal filename As String)
+        MyBase.New(filename)
+    End Sub
+#End Region
+
+#Region "Overrides behaviors"
+    Public Overrides Sub OnInitDefaultRequirement()
+        MyBase.OnInitDefaultRequirement()
+        RequireExist = False
+        RequireVersion = False
+    End Sub
+#End Region
+
+#Region "Shared Methods"
+    Public Shared Shadows Function Find(ByVal p_s_folder As String) As ApdHspFile
+        ' Returns the first match without checking validity, or Nothing when the folder holds no
+        ' such file.
+        Dim m_o_res = ApdResource.FindOne(Of ApdHspFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
+        Return m_o_res
+    End Function
+#End Region
+End Class
+
+End Namespace
