@@ -81,7 +81,7 @@ Namespace Core
             End Set
         End Property
 
-        Public Property IsValid As Boolean
+        Public Property IsValid As Boolean Implements IApdResource.IsValid
             Get
                 Return Me.m_b_IsValid
             End Get

@@ -12,7 +12,7 @@ Public Class ApdVersionFile
     ''' "Company_069.VER" gives 69.0. "Company.VER" gives 0.0, which fails the version requirement.
     ''' </summary>
     Private Const C_S_REGEX_FILENAMEPATTERN As String = "{0}(_(?'MainVersion'\d+)){{0,1}}.VER"
-    Private Const C_S_IO_FILESEARCHPATERNS As String = "{0}*.ver"
+    Private Const C_S_IO_FILESEARCHPATERNS As String = "{0}*.VER"
     Private Const C_S_Default_PREFIX As String = "Company"
 #End Region
 

@@ -238,6 +238,15 @@ Namespace Core
     Private m_b_whatIfMode As Boolean = False
     Private m_b_skipNSCCDL As Boolean = False
 
+    ''' <summary>
+    ''' Gets whether the process only tells what it would do
+    ''' </summary>
+    Public ReadOnly Property WhatIfMode() As Boolean
+      Get
+        Return Me.m_b_whatIfMode
+      End Get
+    End Property
+
 #End Region
 
 #Region "Constructors and initialization"
@@ -295,7 +304,7 @@ Namespace Core
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function Validate() As Boolean
+    Public Function Validate() As Boolean Implements IValid.Validate
       Logger.DebugFormat("Validate context...")
       ' Reset first, so every early return below reports False.
       Me.m_b_isValid = False
