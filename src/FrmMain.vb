@@ -151,6 +151,9 @@ Partial Public Class FrmMain
             Logger.WarnFormat("Custom destination folder: {0}", g_o_updateRunner.DestinationFolder)
             Logger.InfoFormat("Custom destination subfolder : {0}", g_o_updateRunner.CustomPackageName)
             Logger.InfoFormat("Destination folder (full path): {0}", g_o_updateRunner.FullDestinationPath)
+        Else
+            ' A custom folder set by an earlier custom update switched the runner's mode
+            g_o_updateRunner.Mode = En_UpdateModel.PepFolder
         End If
 
         ' Start update

@@ -46,6 +46,15 @@ Public Class ApdPackageTests
         Assert.False(ApdPackage.CreateFromFolder(l_s_root).IsValid)
     End Sub
 
+    <Fact>
+    Public Sub LatestVersionFileIsFoundUnderAnyPrefix()
+        Dim l_s_folder As String = Directory.CreateDirectory(Path.Combine(m_o_folders.Root, "Versions")).FullName
+        File.WriteAllText(Path.Combine(l_s_folder, "Custom_012.VER"), "")
+        File.WriteAllText(Path.Combine(l_s_folder, "Custom_015.VER"), "")
+
+        Assert.Equal(New Version(15, 0), ApdVersionFile.FindLatest(l_s_folder, "Custom").ResVersion)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         m_o_folders.Dispose()
     End Sub

@@ -73,6 +73,25 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
+    Public Sub PepUpdateAfterAFailedCustomUpdateGoesIntoPep()
+        Dim l_s_indobj As String = m_o_folders.WritePackage()
+        Dim l_s_pep As String = m_o_folders.InstallPep()
+        StartFrom(l_s_indobj)
+        ' A custom update into a folder that is gone by then fails
+        Find(Of RadioButton)("RdbUpdateToCustomFolder").Checked = True
+        Find(Of TextBox)("TxtRootOutputFolder").Text = Path.Combine(m_o_folders.Root, "Gone")
+        Find(Of Button)("BtnUpdateCustom").Enabled = True
+        Find(Of Button)("BtnUpdateCustom").PerformClick()
+        Assert.Equal("Update process failed", Find(Of Label)("LblUpdateResult").Text)
+
+        Find(Of RadioButton)("RdbUpdateToPep").Checked = True
+        Find(Of Button)("BtnUpdatePep").PerformClick()
+
+        Assert.Equal("Successful update process", Find(Of Label)("LblUpdateResult").Text)
+        Assert.Equal("package company database", File.ReadAllText(Path.Combine(l_s_pep, "Data", "Databases", "Company.mdb")))
+    End Sub
+
+    <Fact>
     Public Sub UserLinesReachTheWindowAndEveryLineTheLogFile()
         StartFrom(m_o_folders.WritePackage())
         Dim l_o_log As RichTextBox = Find(Of RichTextBox)("RtfUserLog")

@@ -69,6 +69,34 @@ Public Class UpdateToPepTests
     End Sub
 
     <Fact>
+    Public Sub RegisteredDatabaseNamedWithItsVersionIsNotReplacedByAnOlderOne()
+        Dim l_s_indobj As String = m_o_folders.WritePackage()
+        Dim l_s_pep As String = m_o_folders.InstallPep()
+        Dim l_s_database As String = Path.Combine(l_s_pep, "Data", "Databases", "Company_070.mdb")
+        File.WriteAllText(l_s_database, "installed company database 070")
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\ODBC\ODBC.INI\PEP_Aircraft", "DBQ", l_s_database)
+        PepAppInfo.Reload()
+
+        Assert.True(New UpdateRunner(l_s_indobj).Update())
+
+        Assert.Equal("installed company database 070", File.ReadAllText(l_s_database))
+        Assert.False(File.Exists(l_s_database & ".BAK"))
+    End Sub
+
+    <Fact>
+    Public Sub PepWithoutRegisteredVersionIsDetectedByItsFileVersion()
+        Dim l_s_indobj As String = m_o_folders.WritePackage()
+        m_o_folders.InstallPep()
+        Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Airbus\PEP for Windows", True).DeleteValue("Version")
+        PepAppInfo.Reload()
+
+        Dim l_o_runner As New UpdateRunner(l_s_indobj)
+        Assert.True(l_o_runner.IsValid)
+        Assert.True(l_o_runner.Update())
+        Assert.Null(l_o_runner.PepInfo.RegVersion)
+    End Sub
+
+    <Fact>
     Public Sub UpdateNeedsPepAndAValidPackage()
         Dim l_s_indobj As String = m_o_folders.WritePackage()
         Dim l_s_pep As String = m_o_folders.InstallPep()

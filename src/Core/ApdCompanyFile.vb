@@ -27,7 +27,7 @@ Public Class ApdCompanyFile
 
     Private Const C_S_Default_PREFIX As String = "Company"
 
-    Private Const C_S_REGEX_PREFIX As String = "(?'Prefix'.+)(_\d+){0,1}.mdb"
+    Private Const C_S_REGEX_PREFIX As String = "(?'Prefix'.+?)(_\d+){0,1}.mdb"
     Private Const C_S_REGGRP_PREFIX As String = "Prefix"
 #End Region
 

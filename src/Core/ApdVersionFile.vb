@@ -48,9 +48,10 @@ Public Class ApdVersionFile
 #Region "Ovrerides"
     Public Shared Function FindLatest(ByVal p_s_folder As String, Optional ByVal p_s_customprefix As String = C_S_Default_PREFIX) As ApdVersionFile
         Dim m_s_filePattern As String = String.Format(C_S_IO_FILESEARCHPATERNS, p_s_customprefix)
-        ' Keeps only files that exist and have a non-zero version. Items are built with the
-        ' default prefix, so parsing uses "Company" whatever prefix was searched.
-        Dim m_o_files As List(Of ApdVersionFile) = ApdResource.FindAll(Of ApdVersionFile)(p_s_folder, m_s_filePattern, True)
+        ' Keeps only files that exist and have a non-zero version. FindAll builds the items with
+        ' the default prefix, so each one is parsed again with the searched prefix.
+        Dim m_o_files As List(Of ApdVersionFile) = ApdResource.FindAll(Of ApdVersionFile)(p_s_folder, m_s_filePattern, False)
+        m_o_files = m_o_files.ConvertAll(Function(f) New ApdVersionFile(f.FullName, p_s_customprefix)).FindAll(Function(f) f.IsValid)
 
         If m_o_files Is Nothing OrElse m_o_files.Count < 1 Then
             Return Nothing

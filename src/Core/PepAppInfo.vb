@@ -235,8 +235,9 @@ Public NotInheritable Class PepAppInfo
       .SdkFolder = Path.Combine(.ApplicationDirectory, C_S_SUB_PATH_SDKFOLDER)
 
 
-      ' Pep version from registry 
-      .RegVersion = New Version(ToolsRegistry.GetStrRegValueEx(C_S_REGPATH_PEP_VERSION_PATH, C_S_REGVAL_PEP_VERSION, ""))
+      ' Pep version from registry (Nothing when not registered: the file version is used then)
+      Dim v_s_regVersion As String = GetPepVersionFromRegistry()
+      .RegVersion = If(String.IsNullOrEmpty(v_s_regVersion), Nothing, New Version(v_s_regVersion))
 
       'get registered company database file
       .RegCompanyMdbFileName = ToolsRegistry.GetStrRegValueEx(C_S_REGPATH_COMPANY_DATABASE, C_S_REGVAL_COMPANY_DATABASE, "")
@@ -443,11 +444,11 @@ Public NotInheritable Class PepAppInfo
   End Sub
 
   Public Function ToDictionary() As Dictionary(Of String, String) Implements IToDictionary.ToDictionary
-    ' Both RegVersion and BinaryVersion are dereferenced, so this needs an instance where both are
-    ' set, as after a successful detection.
+    ' BinaryVersion is dereferenced, so this needs an instance where it is set, as after a
+    ' successful detection.
     Dim v_D_val As New Dictionary(Of String, String) From _
        {
-         {"Pep version (registered version) ", RegVersion.ToString()}, _
+         {"Pep version (registered version) ", If(RegVersion Is Nothing, "not found", RegVersion.ToString())}, _
          {"Pep version (file version ) ", BinaryVersion.ToString()}, _
          {"Application Directory", ApplicationDirectory}, _
          {"Binary Path", BinaryPath}, _

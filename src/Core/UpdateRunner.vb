@@ -57,7 +57,7 @@ Namespace Core
       End Get
 
       Protected Set(ByVal value As Boolean)
-        m_b_isValid = False
+        m_b_isValid = value
       End Set
     End Property
 
