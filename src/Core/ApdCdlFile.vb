@@ -16,7 +16,7 @@ Public Class ApdCdlFile
     ''' Line numbers start at 1, so this picks the second line.
     ''' </summary>
     Private Const C_I_FILE_LINE_INDEX As Int16 = 2 'Line index (starts in 1)  where we have the version
-    Private Const C_S_DEFAULT_INNER_VERSION As Integer = -1
+    Private Const C_I_DEFAULT_INNER_VERSION As Integer = -1
 #End Region
 
 #Region "Private fields"
@@ -135,7 +135,7 @@ Public Class ApdCdlFile
 
             Dim m_i_innerVersion As Integer
             If Not Integer.TryParse(m_s_line, m_i_innerVersion) Then
-                ResInnerVersion = C_S_DEFAULT_INNER_VERSION
+                ResInnerVersion = C_I_DEFAULT_INNER_VERSION
             End If
             ResInnerVersion = m_i_innerVersion
         End Using

@@ -21,7 +21,7 @@ Namespace Core
         Private m_s_indObjPath As String = String.Empty
         Private m_s_extObjPath As String = String.Empty
 
-        Private m_b_SkioNSCCDL As Boolean = False
+        Private m_b_skipNSCCDL As Boolean = False
 
         Property ResXmlRoot As ApdXmlRootFile
         Property ResCompanyFile As ApdCompanyFile
@@ -50,13 +50,13 @@ Namespace Core
         End Property
 
         ''' <summary>
-        ''' Hidden so that every instance goes through InitRootFOlder and always has an existing
+        ''' Hidden so that every instance goes through InitRootFolder and always has an existing
         ''' root folder.
         ''' </summary>
         Private Sub New()
         End Sub
         Protected Sub New(ByVal p_s_rootFolder As String)
-            InitRootFOlder(p_s_rootFolder)
+            InitRootFolder(p_s_rootFolder)
         End Sub
 
 
@@ -197,13 +197,13 @@ Namespace Core
         ''' <summary>
         ''' check & init the package root folder
         ''' </summary>
-        Private Sub InitRootFOlder(ByVal p_s_rootFOlder As String)
+        Private Sub InitRootFolder(ByVal p_s_rootFolder As String)
             ' Both Nothing and an empty string raise ArgumentNullException. No field is set before
             ' either check throws.
-            If (String.IsNullOrEmpty(p_s_rootFOlder)) Then Throw New ArgumentNullException("Missing APD package path")
-            If (System.IO.Directory.Exists(p_s_rootFOlder) = False) Then Throw New ArgumentOutOfRangeException("Apd package folder not found")
+            If (String.IsNullOrEmpty(p_s_rootFolder)) Then Throw New ArgumentNullException("Missing APD package path")
+            If (System.IO.Directory.Exists(p_s_rootFolder) = False) Then Throw New ArgumentOutOfRangeException("Apd package folder not found")
 
-            m_s_rootFolder = p_s_rootFOlder
+            m_s_rootFolder = p_s_rootFolder
             ' These paths are only combined, not checked to exist; the Find calls in Load receive
             ' them as they are.
             m_s_indObjPath = System.IO.Path.Combine(m_s_rootFolder, C_S_INDOBJ_FOLDER)
@@ -220,7 +220,7 @@ Namespace Core
                 ' NSC lookup below. If no root file is found, the flag stays False, so the NSC
                 ' file is still looked up and required, and validation fails anyway on the missing
                 ' root file.
-                If .ResXmlRoot IsNot Nothing Then .SkipNSCCDL = .ResXmlRoot.SkioNSCCDL
+                If .ResXmlRoot IsNot Nothing Then .SkipNSCCDL = .ResXmlRoot.SkipNSCCDL
                 .ResCompanyFile = ApdCompanyFile.Find(.m_s_indObjPath, "Company")
                 .ResStatusFile = ApdStatusFile.Find(.m_s_indObjPath)
                 .ResLimFiles = ApdLimFile.FindAll(.m_s_indObjPath)

@@ -239,10 +239,10 @@ Namespace Core
 
             ' PadLeft(1) turns a missing group into "0". A digit run beyond Integer range makes
             ' Parse throw OverflowException.
-            Dim m_o_major As Integer = Integer.Parse(p_o_matches.Groups(REGGROUP_MainVersion).Value.PadLeft(1, "0"c))
-            Dim m_o_minor As Integer = Integer.Parse(p_o_matches.Groups(REGGROUP_MinorVersion).Value.PadLeft(1, "0"c))
+            Dim m_i_major As Integer = Integer.Parse(p_o_matches.Groups(REGGROUP_MainVersion).Value.PadLeft(1, "0"c))
+            Dim m_i_minor As Integer = Integer.Parse(p_o_matches.Groups(REGGROUP_MinorVersion).Value.PadLeft(1, "0"c))
 
-            Me.ResVersion = New Version(m_o_major, m_o_minor)
+            Me.ResVersion = New Version(m_i_major, m_i_minor)
         End Sub
 
         ''' <summary>

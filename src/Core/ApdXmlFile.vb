@@ -55,9 +55,9 @@ Public Class ApdXmlFile
     ''' which are unique within one folder.
     ''' </summary>
     Public Shared Shadows Function FindAll(ByVal p_s_folder As String) As Dictionary(Of String, ApdXmlFile)
-        Dim m_o_limfiles As List(Of ApdXmlFile) = ApdResource.FindAll(Of ApdXmlFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
+        Dim m_o_xmlfiles As List(Of ApdXmlFile) = ApdResource.FindAll(Of ApdXmlFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
         Dim m_o_results As New Dictionary(Of String, ApdXmlFile)
-        Call m_o_limfiles.ForEach(
+        Call m_o_xmlfiles.ForEach(
              Sub(item)
                  m_o_results.Add(item.Name, item)
              End Sub)

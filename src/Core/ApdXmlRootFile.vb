@@ -48,7 +48,7 @@ Public Class ApdXmlRootFile
     ''' <summary>
     ''' The package deploys no NSC file and needs none
     ''' </summary>
-    Public Property SkioNSCCDL() As Boolean
+    Public Property SkipNSCCDL() As Boolean
         Get
             Return Me.m_b_skipNscCdl
         End Get
@@ -85,7 +85,7 @@ Public Class ApdXmlRootFile
         Try
             Dim m_o_root As XElement = XDocument.Load(Me.FullName).Root
             Me.PackageName = CStr(m_o_root.Attribute(C_S_ATTR_PACKAGE_NAME))
-            Me.SkioNSCCDL = CType(m_o_root.Attribute(C_S_ATTR_SKIP_NSC_CDL), Boolean?).GetValueOrDefault(False)
+            Me.SkipNSCCDL = CType(m_o_root.Attribute(C_S_ATTR_SKIP_NSC_CDL), Boolean?).GetValueOrDefault(False)
         Catch ex As XmlException
             ModInit.Logger.Warn("Package description file can not be read: " & Me.FullName, ex)
         End Try

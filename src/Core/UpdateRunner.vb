@@ -181,16 +181,16 @@ Namespace Core
 
     Public ReadOnly Property ExpectedLim() As ApdLimFile
       Get
-        Dim s_expctedlimFileName As String = Me.ExpectedLimFileName
+        Dim s_expectedLimFileName As String = Me.ExpectedLimFileName
 
-        If String.IsNullOrEmpty(s_expctedlimFileName) OrElse
+        If String.IsNullOrEmpty(s_expectedLimFileName) OrElse
             Me.SourcePackage Is Nothing OrElse
             Me.SourcePackage.ResLimFiles Is Nothing OrElse
-            Not Me.SourcePackage.ResLimFiles.ContainsKey(s_expctedlimFileName) Then
+            Not Me.SourcePackage.ResLimFiles.ContainsKey(s_expectedLimFileName) Then
           Return Nothing
 
         Else
-          Return Me.SourcePackage.ResLimFiles(s_expctedlimFileName)
+          Return Me.SourcePackage.ResLimFiles(s_expectedLimFileName)
         End If
 
       End Get
@@ -887,24 +887,24 @@ Namespace Core
       Return b_result
     End Function
 
-    Private Function ProcessStepSingleLimFileCustom(ByVal p_o_xmlfile As ApdLimFile) As Boolean
+    Private Function ProcessStepSingleLimFileCustom(ByVal p_o_limfile As ApdLimFile) As Boolean
       Try
-        Logger.DebugFormat(Space(5) & " Processing LIM package version {0} from file {1} ", p_o_xmlfile.ResVersion, p_o_xmlfile.Name)
+        Logger.DebugFormat(Space(5) & " Processing LIM package version {0} from file {1} ", p_o_limfile.ResVersion, p_o_limfile.Name)
 
         ' Formatting happens after Path.Combine, so the {0}/{1} placeholders survive the combine.
         ' Version 3.2 gives "<root>\Data\LIM_3_2".
         Dim s_destFolder As String = Path.Combine(Me.FullDestinationPath, C_S_CPATH_LIMFOLDER_PATTERN)
 
         ' Create destination subfolder
-        s_destFolder = String.Format(s_destFolder, p_o_xmlfile.ResVersion.Major, p_o_xmlfile.ResVersion.Minor)
+        s_destFolder = String.Format(s_destFolder, p_o_limfile.ResVersion.Major, p_o_limfile.ResVersion.Minor)
         CreateDirectoryEx(s_destFolder, False)
 
         ' Deploy LIM package
-        ToolsZip.ExtractZipToFolder(p_o_xmlfile.FullName, s_destFolder)
+        ToolsZip.ExtractZipToFolder(p_o_limfile.FullName, s_destFolder)
 
         Return True
       Catch ex As Exception
-        Logger.Error("An error occurred while processing of the limit file " & p_o_xmlfile.Name, ex)
+        Logger.Error("An error occurred while processing of the limit file " & p_o_limfile.Name, ex)
       End Try
 
       Return False
@@ -1145,7 +1145,7 @@ Namespace Core
 
 #Region "Optional update processes"
 
-    Private Function ProcessStepNscFile(ByVal p_o_rootFolder As String) As Boolean
+    Private Function ProcessStepNscFile(ByVal p_s_rootFolder As String) As Boolean
       Try
         Dim s_sourcePath As String = Me.SourcePackage.ResNscFile.FullName
         Dim s_fileName As String = "NSC.XML"
@@ -1153,11 +1153,11 @@ Namespace Core
         Dim i_packageVersion As Integer
 
         If Me.Mode = En_UpdateModel.PepFolder Then
-          Dim o_ApdNscInfo As ApdNscFile = Me.PepInfo.ResNscFile
-          Dim o_apdPackage As ApdNscFile = Me.SourcePackage.ResNscFile
+          Dim o_currentNscFile As ApdNscFile = Me.PepInfo.ResNscFile
+          Dim o_packageNscFile As ApdNscFile = Me.SourcePackage.ResNscFile
 
-          i_currentVersion = o_ApdNscInfo.ResVersion.Major
-          i_packageVersion = o_apdPackage.ResVersion.Major
+          i_currentVersion = o_currentNscFile.ResVersion.Major
+          i_packageVersion = o_packageNscFile.ResVersion.Major
 
           ' In PepFolder mode NSC.xml is copied only when the package major version is strictly
           ' greater. In CustomFolder mode both versions stay 0, the copy always happens, and they
@@ -1172,14 +1172,14 @@ Namespace Core
         End If
 
         ' Copy nsc to LSP folder
-        Dim s_destFolder As String = Path.Combine(p_o_rootFolder, C_S_CPATH_LSP_FOLDER)
+        Dim s_destFolder As String = Path.Combine(p_s_rootFolder, C_S_CPATH_LSP_FOLDER)
         Dim s_destPath As String = Path.Combine(s_destFolder, s_fileName)
 
         CreateDirectoryEx(s_destFolder, False)
         FileCopyEx(s_sourcePath, s_destPath, True, True, False)
 
         ' Copy nsc to HSP folder
-        s_destFolder = Path.Combine(p_o_rootFolder, C_S_CPATH_HSP_FOLDER)
+        s_destFolder = Path.Combine(p_s_rootFolder, C_S_CPATH_HSP_FOLDER)
         s_destPath = Path.Combine(s_destFolder, s_fileName)
 
         CreateDirectoryEx(s_destFolder, False)
