@@ -42,8 +42,7 @@ Public Class ApdAddOnsFile
     Public Shared Shadows Function Find(p_s_folder As String) As ApdAddOnsFile
         ' Returns the first match without checking validity, or Nothing when the folder holds no
         ' such file.
-        Dim m_o_res = ApdResource.FindOne(Of ApdAddOnsFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
-        Return m_o_res
+        Return ApdResource.FindOne(Of ApdAddOnsFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
     End Function
 #End Region
 End Class

@@ -126,7 +126,6 @@ Public Class ApdCdlFile
     ''' </summary>
     Protected Sub ExtractInnerVersion()
         Dim m_s_line As String = String.Empty
-        Dim m_s_version As String = String.Empty
 
         Using m_o_reader As TextReader = System.IO.File.OpenText(Me.FullName)
             For i As Integer = 1 To C_I_FILE_LINE_INDEX

@@ -152,8 +152,7 @@ Public Class ApdCompanyFile
     ''' </summary>
     Public Shared Shadows Function Find(ByVal p_s_folder As String, Optional ByVal p_s_customprefix As String = C_S_Default_PREFIX) As ApdCompanyFile
         Dim m_s_filePattern As String = String.Format(C_S_IO_FILESEARCHPATERNS, p_s_customprefix)
-        Dim m_o_file As ApdCompanyFile = ApdResource.FindOne(Of ApdCompanyFile)(p_s_folder, m_s_filePattern)
-        Return m_o_file
+        Return ApdResource.FindOne(Of ApdCompanyFile)(p_s_folder, m_s_filePattern)
     End Function
     '-----------------------------
     'Reference for registry regex: http://www.regular-expressions.info/named.html

@@ -42,8 +42,7 @@ Public Class ApdHspFile
     Public Shared Shadows Function Find(ByVal p_s_folder As String) As ApdHspFile
         ' Returns the first match without checking validity, or Nothing when the folder holds no
         ' such file.
-        Dim m_o_res = ApdResource.FindOne(Of ApdHspFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
-        Return m_o_res
+        Return ApdResource.FindOne(Of ApdHspFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
     End Function
 #End Region
 End Class

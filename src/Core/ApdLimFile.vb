@@ -49,8 +49,7 @@ Public Class ApdLimFile
 
         ' There is no zero padding: 3.12 gives "LIM_3_12.zip". This only round-trips with the
         ' regex for parts up to 99.
-        Dim m_s_res As String = String.Format(C_S_FILENAMEPATTERN, p_o_version.Major, p_o_version.Minor)
-        Return m_s_res
+        Return String.Format(C_S_FILENAMEPATTERN, p_o_version.Major, p_o_version.Minor)
     End Function
 
     ''' <summary>

@@ -42,8 +42,7 @@ Public Class ApdLspFile
     Public Shared Shadows Function Find(ByVal p_s_folder As String) As ApdLspFile
         ' Returns the first match without checking validity, or Nothing when the folder holds no
         ' such file.
-        Dim m_o_res As ApdLspFile = ApdResource.FindOne(Of ApdLspFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
-        Return m_o_res
+        Return ApdResource.FindOne(Of ApdLspFile)(p_s_folder, C_S_IO_FILESEARCHPATERNS)
     End Function
 #End Region
 

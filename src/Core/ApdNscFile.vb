@@ -86,8 +86,7 @@ Public Class ApdNscFile
         If Not String.IsNullOrEmpty(p_s_overrideSearchPattern) Then m_s_filePattern = p_s_overrideSearchPattern
 
         ' Returns the first match without checking validity.
-        Dim m_o_res As ApdNscFile = ApdResource.FindOne(Of ApdNscFile)(p_s_folder, m_s_filePattern)
-        Return m_o_res
+        Return ApdResource.FindOne(Of ApdNscFile)(p_s_folder, m_s_filePattern)
     End Function
 #End Region
 

@@ -1,6 +1,4 @@
 Imports APD2PEP.Core.Log
-Imports APD2PEP.Core.IO
-Imports APD2PEP.Core.Helper
 
 Namespace Core
     ''' <summary>

@@ -39,7 +39,6 @@ Public Class ApdVersionFile
     ''' </summary>
     Public Sub New(ByVal filename As String, p_s_prefixName As String)
         MyBase.New(filename)
-        Me.NamePrefix = C_S_Default_PREFIX
         Me.NamePrefix = p_s_prefixName
         Me.SetFullFileName(filename)
     End Sub
@@ -61,8 +60,7 @@ Public Class ApdVersionFile
         ' unstable, so among equal versions the winner is not fixed.
         m_o_files.Sort() 'Use CompareTo implementation in object to detect highest version file
 
-        Dim m_o_res As ApdVersionFile = m_o_files(m_o_files.Count - 1)
-        Return m_o_res
+        Return m_o_files(m_o_files.Count - 1)
     End Function
 
     Public Overrides Sub OnInitDefaultRequirement()

@@ -46,8 +46,7 @@ Public Class ApdXmlFile
 
         ' There is no zero padding: 10.2 gives "XML_10_2.zip". This only round-trips with the
         ' regex for parts up to 99.
-        Dim m_s_res As String = String.Format(C_S_FILENAMEPATTERN, p_o_version.Major, p_o_version.Minor)
-        Return m_s_res
+        Return String.Format(C_S_FILENAMEPATTERN, p_o_version.Major, p_o_version.Minor)
     End Function
 
     ''' <summary>

@@ -321,8 +321,7 @@ Public NotInheritable Class PepAppInfo
   ''' To get pep version from registry
   ''' </summary>
   Private Shared Function GetPepVersionFromRegistry() As String
-    Dim v_S_value As String = ToolsRegistry.GetStrRegValueEx(C_S_REGPATH_PEP_VERSION_PATH, C_S_REGVAL_PEP_VERSION, "")
-    Return v_S_value
+    Return ToolsRegistry.GetStrRegValueEx(C_S_REGPATH_PEP_VERSION_PATH, C_S_REGVAL_PEP_VERSION, "")
   End Function
 
   ''' <summary>
