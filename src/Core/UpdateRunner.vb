@@ -602,7 +602,7 @@ Namespace Core
         Throw New Exception("Destination folder do not exist")
       End If
 
-      ' PATCH 12 : Fix missing create folder and added mandatory write right test on destination folder
+      ' Write access is required on the destination folder, and the missing subfolder is created
 
       Logger.DebugFormat("Ensure Write accessright on destination folder ...")
       If Not EnsureFolderReadWrite(Me.DestinationFolder, True, True) Then
